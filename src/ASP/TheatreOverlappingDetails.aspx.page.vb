@@ -80,7 +80,7 @@ Namespace ASP
             parser.AddParsedSubObject(theatreStyleLink)
             ' Reads a fixed slice of the string resource registered in FrameworkInitialize, so it
             ' must stay in step with that resource.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 1753, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 98, True))
             Return head
         End Function
 
