@@ -1,21 +1,15 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Net
-Imports System.Net.Http
-Imports System.Text.RegularExpressions
-Imports Xunit
-
 ' Runs ./start.sh on a test port for the tests, and ends it and its servers afterwards.
 Public Class Site
     Implements IDisposable
 
+    Private Const Port As String = "8095"
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "../../../.."))
-    Public ReadOnly Client As New HttpClient With {.BaseAddress = New Uri("http://127.0.0.1:8095/")}
+    Public ReadOnly Client As New HttpClient With {.BaseAddress = New Uri("http://127.0.0.1:" & Port & "/")}
     Private ReadOnly Server As Process
 
     Public Sub New()
         Dim start As New ProcessStartInfo("bash", "start.sh") With {.WorkingDirectory = Root}
-        start.Environment("PORT") = "8095"
+        start.Environment("PORT") = Port
         Server = Process.Start(start)
         ' A fresh machine installs the servers and builds first.
         Dim deadline = DateTime.Now.AddMinutes(20)
