@@ -65,19 +65,15 @@ Namespace ASP
         <DebuggerNonUserCode>
         Private Function __BuildControl__control2() As System.Web.UI.HtmlControls.HtmlHead
             Dim head As New System.Web.UI.HtmlControls.HtmlHead("head")
-            Dim jqueryUiLink, emrStyleLink, theatreStyleLink As System.Web.UI.HtmlControls.HtmlLink
             Dim parser As System.Web.UI.IParserAccessor = head
             ' jQuery must load before jQuery UI, which extends it; swapping these two tags breaks
             ' every widget call.
             parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & "    <script type=""text/javascript"" src=""../jqueryui/js/jquery-1.9.0.js""></script>" & vbCrLf & "    <script type=""text/javascript"" src=""../jqueryui/js/jquery-ui-1.10.0.custom.js""></script>" & vbCrLf & "    "))
             ' Stylesheet order matters: with equal specificity later sheets win, so the theatre
             ' styles override the shared EMR and jQuery UI themes.
-            jqueryUiLink = __BuildControl__control3()
-            parser.AddParsedSubObject(jqueryUiLink)
-            emrStyleLink = __BuildControl__control4()
-            parser.AddParsedSubObject(emrStyleLink)
-            theatreStyleLink = __BuildControl__control5()
-            parser.AddParsedSubObject(theatreStyleLink)
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControl__control5())
             ' Reads a fixed slice of the string resource registered in FrameworkInitialize, so it
             ' must stay in step with that resource.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 98, True))
@@ -101,15 +97,11 @@ Namespace ASP
         Private Sub __BuildControlTree(ByVal __ctrl As theatre_theatreoverlappingdetails_aspx)
             ' Culture is initialised before any controls are created so the whole tree sees it.
             Me.InitializeCulture()
-            Dim head As System.Web.UI.HtmlControls.HtmlHead
-            Dim form As System.Web.UI.HtmlControls.HtmlForm
             Dim parser As System.Web.UI.IParserAccessor = __ctrl
             parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            head = __BuildControl__control2()
-            parser.AddParsedSubObject(head)
+            parser.AddParsedSubObject(__BuildControl__control2())
             parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & "<body>" & vbCrLf & "    "))
-            form = __BuildControlform1()
-            parser.AddParsedSubObject(form)
+            parser.AddParsedSubObject(__BuildControlform1())
             parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf))
         End Sub
 
